@@ -198,6 +198,20 @@ namespace DltIdAx4Lib
         [DispId(44)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string DLTGetFicheroFirma();
+
+        [DispId(45)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string DLTGetNumeroSoporte();
+
+        [DispId(46)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string DLTGetDomicilio4();
+
+        [DispId(47)]
+        [return: MarshalAs(UnmanagedType.BStr)]
+        public virtual extern string DLTGetCodigoPostal();
+
+        public virtual extern event _IDltIdEvents_OnDocumentCapturedEventHandler OnDocumentCaptured;
     }
 
     /// <summary>
