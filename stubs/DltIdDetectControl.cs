@@ -18,6 +18,7 @@ namespace DltIdStub
         private readonly System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer();
         private DateTime capturado;
         private int tipoDocumento;
+        private bool capturando;
 
         public event _IDltIdEvents_OnDocumentCapturedEventHandler OnDocumentCaptured;
 
@@ -32,11 +33,13 @@ namespace DltIdStub
         {
             tipoDocumento = TipoDocumento;
             capturado = DateTime.MinValue;
+            capturando = true;
             timer.Start();
         }
 
         public void DLTEndDocumentCapture()
         {
+            capturando = false;
             timer.Stop();
         }
 
@@ -51,7 +54,7 @@ namespace DltIdStub
             int res = Escaner.GetDocument(tipoDocumento, 1);
             if (OnDocumentCaptured != null)
                 OnDocumentCaptured(res);
-            if (capturado != DateTime.MinValue)
+            if (capturando)
                 timer.Start();
         }
     }

@@ -36,7 +36,7 @@ Partial Public Class Form1
     Friend WithEvents provincia As System.Windows.Forms.TextBox
     Friend WithEvents provinciaDeNacimiento As System.Windows.Forms.TextBox
     Friend WithEvents hijoDe As System.Windows.Forms.TextBox
-    Friend WithEvents AxDLTid1 As AxZalraDor.AxDltIdAx
+    Friend WithEvents AxDLTid1 As AxDltIdAx4Lib.AxDltIdAx
     Friend WithEvents Pais As System.Windows.Forms.TextBox
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form1))
@@ -60,7 +60,7 @@ Partial Public Class Form1
         Me.localidadDeNacimiento = New System.Windows.Forms.TextBox()
         Me.provincia = New System.Windows.Forms.TextBox()
         Me.provinciaDeNacimiento = New System.Windows.Forms.TextBox()
-        Me.AxDLTid1 = New AxZalraDor.AxDltIdAx()
+        Me.AxDLTid1 = New AxDltIdAx4Lib.AxDltIdAx()
         CType(Me.AxDLTid1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '

@@ -1,5 +1,3 @@
-Imports DltIdAx2Lib
-
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
@@ -22,7 +20,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim idrecognition As DltId
+        Dim idrecognition As DltIdObj
         ' The ProgID must be registered on the machine, otherwise CreateObject throws here.
         idrecognition = CreateObject("DltIdAx2.DltId.1", "")
         idrecognition.DLTDoOperation(5, 1)
