@@ -47,7 +47,8 @@ namespace DltIdStub
         public DltIdSecurityVerificationStatus DLTGetGlobalStatus()
         {
             bool hecho = false, aviso = false;
-            for (int i = 0; i < DLTGetVerificationItemsCount(); i++)
+            int items = DLTGetVerificationItemsCount();
+            for (int i = 0; i < items; i++)
             {
                 DltIdSecurityVerificationItem item = DLTGetVerificationItem(i);
                 if (item.done != 1)

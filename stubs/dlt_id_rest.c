@@ -30,19 +30,18 @@ static char *trim(char *s)
     return s;
 }
 
-/* Value of key in [section] (section NULL: anywhere) of path into out; 1 when found. */
+/* Value of key in [section] of the ini file path into out; 1 when found. */
 static int leer_clave(const char *path, const char *section, const char *key, char *out, size_t size)
 {
     char line[1024], *l, *eq;
-    int en_seccion = section == NULL, found = 0;
+    int en_seccion = 0, found = 0;
     FILE *f = fopen(path, "r");
     if (!f)
         return 0;
     while (!found && fgets(line, sizeof line, f)) {
         l = trim(line);
         if (*l == '[') {
-            if (section)
-                en_seccion = strncasecmp(l + 1, section, strlen(section)) == 0 && l[1 + strlen(section)] == ']';
+            en_seccion = strncasecmp(l + 1, section, strlen(section)) == 0 && l[1 + strlen(section)] == ']';
         } else if (en_seccion && *l != ';' && (eq = strchr(l, '=')) != NULL) {
             *eq = 0;
             if (strcmp(trim(l), key) == 0) {
@@ -59,29 +58,25 @@ static int leer_clave(const char *path, const char *section, const char *key, ch
 static int documento_escaner(char *out, size_t size)
 {
     Dl_info info;
-    char ini[1024], doc[512], *slash;
+    char ini[1024], doc[512], *p;
+    int carpeta;
     if (!dladdr((void *)documento_escaner, &info) || !info.dli_fname)
         return 0;
-    snprintf(ini, sizeof ini, "%s", info.dli_fname);
-    slash = strrchr(ini, '/');
-    snprintf(slash ? slash + 1 : ini, sizeof ini - (slash ? (size_t)(slash + 1 - ini) : 0), "DltIdStub.ini");
+    p = strrchr(info.dli_fname, '/');
+    carpeta = p ? (int)(p + 1 - info.dli_fname) : 0;
+    snprintf(ini, sizeof ini, "%.*sDltIdStub.ini", carpeta, info.dli_fname);
     if (!leer_clave(ini, "ESCANER", "documento", doc, sizeof doc) || !*doc)
         return 0;
-    for (slash = doc; *slash; slash++)
-        if (*slash == '\\')
-            *slash = '/';
-    if (doc[0] == '/') {
-        snprintf(out, size, "%s", doc);
-    } else {
-        slash = strrchr(ini, '/');
-        snprintf(out, size, "%.*s%s", slash ? (int)(slash + 1 - ini) : 0, ini, doc);
-    }
+    for (p = doc; *p; p++)
+        if (*p == '\\')
+            *p = '/';
+    snprintf(out, size, "%.*s%s", doc[0] == '/' ? 0 : carpeta, info.dli_fname, doc);
     return 1;
 }
 
 int DLT_CHEQUE_COMIDA(struct DLT_Cheque_Comida *c)
 {
-    char path[1024], valor[128];
+    char path[1024], line[1024], *l, *eq, *valor;
     FILE *f;
     if (c->por_fichero) {
         snprintf(path, sizeof path, "%.*s", (int)sizeof c->archivo, c->archivo);
@@ -90,11 +85,24 @@ int DLT_CHEQUE_COMIDA(struct DLT_Cheque_Comida *c)
     }
     if ((f = fopen(path, "r")) == NULL)
         return -1;
+    c->codigo_linea[0] = 0;
+    c->tipo_cheque = c->importe = c->tickets_restan = 0;
+    while (fgets(line, sizeof line, f)) {
+        l = trim(line);
+        if (*l == ';' || (eq = strchr(l, '=')) == NULL)
+            continue;
+        *eq = 0;
+        l = trim(l);
+        valor = trim(eq + 1);
+        if (strcmp(l, "codigo_linea") == 0)
+            snprintf(c->codigo_linea, sizeof c->codigo_linea, "%s", valor);
+        else if (strcmp(l, "tipo_cheque") == 0)
+            c->tipo_cheque = atoi(valor);
+        else if (strcmp(l, "importe") == 0)
+            c->importe = atoi(valor);
+        else if (strcmp(l, "tickets_restan") == 0)
+            c->tickets_restan = atoi(valor);
+    }
     fclose(f);
-    if (!leer_clave(path, NULL, "codigo_linea", c->codigo_linea, sizeof c->codigo_linea) || !c->codigo_linea[0])
-        return -7;
-    c->tipo_cheque = leer_clave(path, NULL, "tipo_cheque", valor, sizeof valor) ? atoi(valor) : 0;
-    c->importe = leer_clave(path, NULL, "importe", valor, sizeof valor) ? atoi(valor) : 0;
-    c->tickets_restan = leer_clave(path, NULL, "tickets_restan", valor, sizeof valor) ? atoi(valor) : 0;
-    return 0;
+    return c->codigo_linea[0] ? 0 : -7;
 }
