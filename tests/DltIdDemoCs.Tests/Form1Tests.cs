@@ -217,7 +217,9 @@ namespace DltIdDemoCs.Tests
             Ui.Get<ListBox>(form, "m_lstResults").Items.Clear();
             string scan = Scan("tipo_documento=P", "numero_passaporte=X3");
             Settings(scan);
-            Assert.That(Ui.Pump(() => control.DLTGetNumeroPassaporte() != "", 1000), Is.False);
+            bool read = false;
+            Ui.Run(() => read = Ui.Pump(() => control.DLTGetNumeroPassaporte() != "", 1000));
+            Assert.That(read, Is.False);
         }
     }
 }

@@ -96,8 +96,7 @@ namespace DltIdDemoCs.Tests
             Directory.CreateDirectory(folder);
             Settings(Sample("dni.txt"));
             form = new Form1();
-            form.Show();
-            Application.DoEvents();
+            Ui.Run(() => { form.Show(); Application.DoEvents(); });
         }
 
         [TearDown]
