@@ -1,3 +1,4 @@
+using System;
 using System.Collections.Generic;
 using System.Windows.Forms;
 using NUnit.Framework;
@@ -9,13 +10,13 @@ namespace DltIdDemoCs.Tests
     {
         private const string Refused = "No se ha podido registrar el producto. Asegurese que el codigo proporcionado es correcto";
 
-        /// <summary>Opens the dialog from its menu, reads a label, sends code with Registrar.</summary>
-        private List<string> Register(string item, string label, string box, string code, out string shown)
+        /// <summary>Opens the dialog from its menu, reads what it shows, sends code with Registrar.</summary>
+        private List<string> Register(string item, Func<Form, string> read, string box, string code, out string shown)
         {
             string text = null;
             List<string> messages = Menu("Registrar", item, dialog =>
             {
-                text = Ui.Get<Label>(dialog, label).Text;
+                text = read(dialog);
                 Ui.Get<TextBox>(dialog, box).Text = code;
                 Ui.Get<Button>(dialog, "m_btRegistrar").PerformClick();
             });
@@ -23,17 +24,14 @@ namespace DltIdDemoCs.Tests
             return messages;
         }
 
+        private static string Label(Form dialog, string name) { return Ui.Get<Label>(dialog, name).Text; }
+
         [TestCase("ABC-123")]
         [TestCase("")]
         public void DltIdShowsStateAndSerialAndRefusesTheCode(string code)
         {
-            string serial = null;
-            List<string> messages = Menu("Registrar", "DltId", dialog =>
-            {
-                serial = Ui.Get<Label>(dialog, "m_lbStatus").Text + "|" + Ui.Get<TextBox>(dialog, "m_edNumSerie").Text;
-                Ui.Get<TextBox>(dialog, "m_edCodigo").Text = code;
-                Ui.Get<Button>(dialog, "m_btRegistrar").PerformClick();
-            });
+            string serial;
+            List<string> messages = Register("DltId", dialog => Label(dialog, "m_lbStatus") + "|" + Ui.Get<TextBox>(dialog, "m_edNumSerie").Text, "m_edCodigo", code, out serial);
             Assert.That(serial, Is.EqualTo("Producto No Registrado|STUB-0001"));
             Assert.That(messages, Is.EqualTo(new[] { Refused }));
         }
@@ -42,7 +40,7 @@ namespace DltIdDemoCs.Tests
         public void DltIdServerShowsStateAndRefusesTheCode()
         {
             string status;
-            Assert.That(Register("DltId Server", "m_lbStatus", "m_tbCodigo", "ABC-123", out status), Is.EqualTo(new[] { Refused }));
+            Assert.That(Register("DltId Server", dialog => Label(dialog, "m_lbStatus"), "m_tbCodigo", "ABC-123", out status), Is.EqualTo(new[] { Refused }));
             Assert.That(status, Is.EqualTo("Producto No Registrado"));
         }
 
@@ -50,7 +48,7 @@ namespace DltIdDemoCs.Tests
         public void TicketsRestaurantShowsCreditsAndRefusesTheCode()
         {
             string credits;
-            Assert.That(Register("Tickets Restaurant", "m_lbInstalados", "m_tbCodigo", "ABC-123", out credits), Is.EqualTo(new[] { Refused }));
+            Assert.That(Register("Tickets Restaurant", dialog => Label(dialog, "m_lbInstalados"), "m_tbCodigo", "ABC-123", out credits), Is.EqualTo(new[] { Refused }));
             Assert.That(credits, Is.EqualTo("0"));
         }
     }
