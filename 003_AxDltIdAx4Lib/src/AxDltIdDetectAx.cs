@@ -99,6 +99,12 @@ namespace AxDltIdAx4Lib
                 base.SetVisibleCore(value);
         }
 
+        /// <summary>Mono's AxHost throws here: a windowless host has no mnemonics.</summary>
+        protected override bool ProcessMnemonic(char charCode)
+        {
+            return ControlObject.ComAvailable && base.ProcessMnemonic(charCode);
+        }
+
         internal void RaiseOnOnDocumentCaptured(object sender, _IDltIdEvents_OnDocumentCapturedEvent e)
         {
             if ((this.OnDocumentCaptured != null))

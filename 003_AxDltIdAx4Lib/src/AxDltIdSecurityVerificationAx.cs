@@ -63,6 +63,12 @@ namespace AxDltIdAx4Lib
             if (ControlObject.ComAvailable)
                 base.SetVisibleCore(value);
         }
+
+        /// <summary>Mono's AxHost throws here: a windowless host has no mnemonics.</summary>
+        protected override bool ProcessMnemonic(char charCode)
+        {
+            return ControlObject.ComAvailable && base.ProcessMnemonic(charCode);
+        }
     }
 
 }
