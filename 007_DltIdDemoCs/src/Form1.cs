@@ -399,6 +399,7 @@ namespace DltIdDemoCs
 			// 
 			// m_cbTipoDoc
 			// 
+			this.m_cbTipoDoc.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
 			this.m_cbTipoDoc.Items.AddRange(new object[] {
 															 "Autodetectar",
 															 "Imagen",

@@ -47,6 +47,7 @@ namespace DltIdDemoCs.Tests
         [Test]
         public void IdentityDocumentReadsBothSidesAndListsFieldsAndFirstImage()
         {
+            Ui.Type(Ui.Get<ComboBox>(form, "m_cbTipoDoc"), "xyz");
             Assert.That(Click("m_btDocId"), Is.Empty);
             Assert.That(Results(), Has.Member("-Tipo Documento: I").And.Member("-Número Documento: 12345678Z")
                 .And.Member("-Nombre: MARIA GARCIA LOPEZ").And.Member("-Domicilio: C. MAYOR 1, MADRID, MADRID, ")

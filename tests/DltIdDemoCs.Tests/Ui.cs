@@ -62,6 +62,20 @@ namespace DltIdDemoCs.Tests
             return done();
         }
 
+        /// <summary>
+        /// Types text into a control as the keyboard does: a WM_CHAR a character, posted to its
+        /// window and handled by the message loop (Mono's XplatUI posts it).
+        /// </summary>
+        public static void Type(Control control, string text)
+        {
+            Type msg = typeof(Control).Assembly.GetType("System.Windows.Forms.Msg");
+            MethodInfo post = typeof(Control).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("PostMessage",
+                BindingFlags.Static | BindingFlags.NonPublic | BindingFlags.Public, null, new[] { typeof(IntPtr), msg, typeof(IntPtr), typeof(IntPtr) }, null);
+            foreach (char c in text)
+                post.Invoke(null, new object[] { control.Handle, Enum.ToObject(msg, 0x102), (IntPtr)c, IntPtr.Zero });
+            Application.DoEvents();
+        }
+
         public static object Field(object target, string name)
         {
             for (Type t = target.GetType(); t != null; t = t.BaseType)
