@@ -24,10 +24,8 @@ namespace AxZalteRia
             {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ProcessCheck", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            ZalteRia.CheckFoodResult ret = default(ZalteRia.CheckFoodResult);
             // config is passed by reference, so the control may change the caller's copy.
-            ret = ocx.ProcessCheck(ref config);
-            return ret;
+            return ocx.ProcessCheck(ref config);
         }
 
         public virtual ZalteRia.CheckFoodResult DecodeCheck(string codeline)
@@ -36,9 +34,7 @@ namespace AxZalteRia
             {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DecodeCheck", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            ZalteRia.CheckFoodResult ret = default(ZalteRia.CheckFoodResult);
-            ret = ocx.DecodeCheck(codeline);
-            return ret;
+            return ocx.DecodeCheck(codeline);
         }
 
         protected override void AttachInterfaces()

@@ -17,10 +17,8 @@ namespace DltIdAx4Lib
         private void Init()
         {
             // Find the connection point.
-            System.Runtime.InteropServices.ComTypes.IConnectionPoint tmpConnectionPoint = null;
             System.Guid tmp = new System.Guid(new byte[] {0x30, 0x8a, 0x8e, 0x81, 0x40, 0xea, 0xa8, 0x4d,0xa7, 0x77,0xce, 0xe5, 0x93, 0xdf, 0x58, 0xde});
-            m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out tmpConnectionPoint);
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)tmpConnectionPoint;
+            m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out m_ConnectionPoint);
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
@@ -37,7 +35,7 @@ namespace DltIdAx4Lib
 					Init();
 
 				int cookie;
-				_IDltIdEvents_SinkHelper tmp = new _IDltIdEvents_SinkHelper(); ;
+				_IDltIdEvents_SinkHelper tmp = new _IDltIdEvents_SinkHelper();
 				// Advise runs before the helper is stored, so if it throws, nothing is added; the
 				// cookie is kept for Unadvise.
 				m_ConnectionPoint.Advise(tmp, out cookie);

@@ -11,10 +11,8 @@ namespace ZalraDor
 
 		private void Init()
 		{
-			global::System.Runtime.InteropServices.ComTypes.IConnectionPoint pCP = null;
 			global::System.Guid gUID = new global::System.Guid("c75b2587-3bf8-41f8-82a7-fe191c19df07");
-			m_ConnectionPointContainer.FindConnectionPoint(ref gUID, out pCP);
-			m_ConnectionPoint = (global::System.Runtime.InteropServices.ComTypes.IConnectionPoint)pCP;
+			m_ConnectionPointContainer.FindConnectionPoint(ref gUID, out m_ConnectionPoint);
 			m_aEventSinkHelpers = new global::System.Collections.ArrayList();
 		}
 
