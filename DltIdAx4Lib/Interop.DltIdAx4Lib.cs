@@ -17,8 +17,8 @@ namespace DltIdAx4Lib
         private void Init()
         {
             // Find the connection point.
-            System.Guid tmp = new System.Guid(new byte[] {0x30, 0x8a, 0x8e, 0x81, 0x40, 0xea, 0xa8, 0x4d,0xa7, 0x77,0xce, 0xe5, 0x93, 0xdf, 0x58, 0xde});
-            m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out m_ConnectionPoint);
+            System.Guid guid = new System.Guid(new byte[] {0x30, 0x8a, 0x8e, 0x81, 0x40, 0xea, 0xa8, 0x4d,0xa7, 0x77,0xce, 0xe5, 0x93, 0xdf, 0x58, 0xde});
+            m_ConnectionPointContainer.FindConnectionPoint(ref guid, out m_ConnectionPoint);
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
@@ -35,13 +35,13 @@ namespace DltIdAx4Lib
 					Init();
 
 				int cookie;
-				_IDltIdEvents_SinkHelper tmp = new _IDltIdEvents_SinkHelper();
+				_IDltIdEvents_SinkHelper sink = new _IDltIdEvents_SinkHelper();
 				// Advise runs before the helper is stored, so if it throws, nothing is added; the
 				// cookie is kept for Unadvise.
-				m_ConnectionPoint.Advise(tmp, out cookie);
-				tmp.m_dwCookie = cookie;
-				tmp.m_OnDocumentCapturedDelegate = value;
-				m_aEventSinkHelpers.Add(tmp);
+				m_ConnectionPoint.Advise(sink, out cookie);
+				sink.m_dwCookie = cookie;
+				sink.m_OnDocumentCapturedDelegate = value;
+				m_aEventSinkHelpers.Add(sink);
 			}
         }
 
@@ -61,14 +61,14 @@ namespace DltIdAx4Lib
 				int helperTotalCount = m_aEventSinkHelpers.Count;
 				for (int i = 0; i < helperTotalCount; ++i)
 				{
-					_IDltIdEvents_SinkHelper tmp = (_IDltIdEvents_SinkHelper)m_aEventSinkHelpers[i];
+					_IDltIdEvents_SinkHelper sink = (_IDltIdEvents_SinkHelper)m_aEventSinkHelpers[i];
 					// Remove the sink if it holds the delegate we're trying to remove.
-					if (tmp.m_OnDocumentCapturedDelegate != null && tmp.m_OnDocumentCapturedDelegate.Equals(value))
+					if (sink.m_OnDocumentCapturedDelegate != null && sink.m_OnDocumentCapturedDelegate.Equals(value))
 					{
 						// Only the first sink holding an equal delegate is removed, so a delegate
 						// added twice needs two removals.
 						m_aEventSinkHelpers.RemoveAt(i);
-						m_ConnectionPoint.Unadvise(tmp.m_dwCookie);
+						m_ConnectionPoint.Unadvise(sink.m_dwCookie);
 						// helperTotalCount was taken before the removal, so a value of 1 means the
 						// list is now empty.
 						if (helperTotalCount == 1) // m_aEventSinkHelpers is now empty.

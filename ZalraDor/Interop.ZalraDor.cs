@@ -11,8 +11,8 @@ namespace ZalraDor
 
 		private void Init()
 		{
-			global::System.Guid gUID = new global::System.Guid("c75b2587-3bf8-41f8-82a7-fe191c19df07");
-			m_ConnectionPointContainer.FindConnectionPoint(ref gUID, out m_ConnectionPoint);
+			global::System.Guid guid = new global::System.Guid("c75b2587-3bf8-41f8-82a7-fe191c19df07");
+			m_ConnectionPointContainer.FindConnectionPoint(ref guid, out m_ConnectionPoint);
 			m_aEventSinkHelpers = new global::System.Collections.ArrayList();
 		}
 
@@ -25,14 +25,14 @@ namespace ZalraDor
 			{
 				Init();
 			}
-			_IVallezaIdEvents_SinkHelper obj = new _IVallezaIdEvents_SinkHelper();
+			_IVallezaIdEvents_SinkHelper sink = new _IVallezaIdEvents_SinkHelper();
 			int pdwCookie = 0;
 			// Each handler gets its own sink and Advise cookie, so Unadvise disconnects only that
 			// handler's sink.
-			m_ConnectionPoint.Advise(obj, out pdwCookie);
-			obj.m_dwCookie = pdwCookie;
-			obj.m_OnDocumentCapturedDelegate = handler;
-			m_aEventSinkHelpers.Add(obj);
+			m_ConnectionPoint.Advise(sink, out pdwCookie);
+			sink.m_dwCookie = pdwCookie;
+			sink.m_OnDocumentCapturedDelegate = handler;
+			m_aEventSinkHelpers.Add(sink);
 		}
 
 		[global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
@@ -44,11 +44,11 @@ namespace ZalraDor
 				int count = m_aEventSinkHelpers.Count;
 				for (int i = 0; i < count; i++)
 				{
-					_IVallezaIdEvents_SinkHelper obj = (_IVallezaIdEvents_SinkHelper)m_aEventSinkHelpers[i];
-					if (obj.m_OnDocumentCapturedDelegate != null && obj.m_OnDocumentCapturedDelegate.Equals(handler))
+					_IVallezaIdEvents_SinkHelper sink = (_IVallezaIdEvents_SinkHelper)m_aEventSinkHelpers[i];
+					if (sink.m_OnDocumentCapturedDelegate != null && sink.m_OnDocumentCapturedDelegate.Equals(handler))
 					{
 						m_aEventSinkHelpers.RemoveAt(i);
-						m_ConnectionPoint.Unadvise(obj.m_dwCookie);
+						m_ConnectionPoint.Unadvise(sink.m_dwCookie);
 						// count was read before RemoveAt, so count <= 1 means the list is now
 						// empty. Releasing the connection point and clearing both fields makes the
 						// next add run Init again.
@@ -66,9 +66,9 @@ namespace ZalraDor
 			}
 		}
 
-		public _IVallezaIdEvents_EventProvider(object RCWFromCCW_Out_arg)
+		public _IVallezaIdEvents_EventProvider(object container)
 		{
-			m_ConnectionPointContainer = (global::System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)RCWFromCCW_Out_arg;
+			m_ConnectionPointContainer = (global::System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)container;
 		}
 
 		[global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
