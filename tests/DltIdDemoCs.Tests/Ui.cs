@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
 using NUnit.Framework;
@@ -24,7 +25,7 @@ namespace DltIdDemoCs.Tests
             Timer timer = new Timer { Interval = 50 };
             timer.Tick += delegate
             {
-                foreach (Form f in new List<Form>(Application.OpenForms.Cast()))
+                foreach (Form f in new List<Form>(Application.OpenForms.Cast<Form>()))
                 {
                     if (seen.Contains(f) || !f.Visible)
                         continue;
@@ -42,12 +43,6 @@ namespace DltIdDemoCs.Tests
             try { action(); }
             finally { timer.Dispose(); }
             return shown;
-        }
-
-        private static IEnumerable<Form> Cast(this FormCollection forms)
-        {
-            foreach (Form f in forms)
-                yield return f;
         }
 
         /// <summary>Runs the message loop until done answers true or the time is up.</summary>
@@ -72,7 +67,7 @@ namespace DltIdDemoCs.Tests
             MethodInfo post = typeof(Control).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("PostMessage",
                 BindingFlags.Static | BindingFlags.NonPublic | BindingFlags.Public, null, new[] { typeof(IntPtr), msg, typeof(IntPtr), typeof(IntPtr) }, null);
             foreach (char c in text)
-                post.Invoke(null, new object[] { control.Handle, Enum.ToObject(msg, 0x102), (IntPtr)c, IntPtr.Zero });
+                post.Invoke(null, new object[] { control.Handle, Enum.Parse(msg, "WM_CHAR"), (IntPtr)c, IntPtr.Zero });
             Application.DoEvents();
         }
 
