@@ -66,8 +66,9 @@ namespace DltIdDemoCs.Tests
             Type msg = typeof(Control).Assembly.GetType("System.Windows.Forms.Msg");
             MethodInfo post = typeof(Control).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("PostMessage",
                 BindingFlags.Static | BindingFlags.NonPublic | BindingFlags.Public, null, new[] { typeof(IntPtr), msg, typeof(IntPtr), typeof(IntPtr) }, null);
+            object wmChar = Enum.Parse(msg, "WM_CHAR");
             foreach (char c in text)
-                post.Invoke(null, new object[] { control.Handle, Enum.Parse(msg, "WM_CHAR"), (IntPtr)c, IntPtr.Zero });
+                post.Invoke(null, new object[] { control.Handle, wmChar, (IntPtr)c, IntPtr.Zero });
             Application.DoEvents();
         }
 
